@@ -660,11 +660,8 @@ Public Class frmMain
     ' Uscita dal programma
     '---------------------------------------------------------------------------------------
     Private Sub btnEsci_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
-        Beep()
-        Dim intUscita As MsgBoxResult = MsgBox("Uscire da Verifica Patch XP ?     ", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Uscita")
-        If intUscita = MsgBoxResult.Yes Then
-            Application.Exit()
-        End If
+        ' frmMain_Closing asks for confirmation, so the question is asked once.
+        Me.Close()
     End Sub
 
 #End Region
@@ -827,10 +824,9 @@ Public Class frmMain
     Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles MyBase.Closing
         Beep()
         Dim intUscita As MsgBoxResult = MsgBox("Uscire da Verifica Patch XP ?     ", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Uscita")
-        ' Answering No cancels the close, so the window stays open.
-        If intUscita = MsgBoxResult.Yes Then
-            Application.Exit()
-        Else
+        ' Answering No cancels the close, so the window stays open. Yes lets the close go on and the
+        ' program ends with its main form; Application.Exit here would raise Closing again.
+        If intUscita <> MsgBoxResult.Yes Then
             e.Cancel = True
         End If
     End Sub

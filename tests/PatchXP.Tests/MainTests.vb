@@ -102,12 +102,19 @@ Imports Patch_XP
         Assert.That(Application.OpenForms.OfType(Of frmSplash).Any(), [Is].False)
     End Sub
 
-    <Test> Public Sub ExitAnsweredNoKeepsTheWindowOpen()
+    <Test> Public Sub ExitAsksOnceAndNoKeepsTheWindowOpenYesClosesIt()
         OpenMain()
         ClickAnswering(Main.btnExit, AddressOf Reply)
 
         Assert.That(Messages.Single(), Does.StartWith("Uscire da Verifica Patch XP ?"))
         Assert.That(Main.Visible AndAlso Not Main.IsDisposed, [Is].True)
+
+        ClickAnswering(Main.btnExit, Sub(f)
+                                         Messages.Add(f.Text)
+                                         f.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick()
+                                     End Sub)
+        Assert.That(Messages.Count, [Is].EqualTo(2))
+        Assert.That(Main.IsDisposed, [Is].True)
     End Sub
 
 End Class
