@@ -39,9 +39,9 @@ Public MustInherit Class FormTest
         Main = Nothing
     End Sub
 
-    ''' <summary>Writes the stand-in installers into Work/Patch and keeps only those named.</summary>
-    Protected Function PatchFolder(ByVal ParamArray names() As String) As String
-        Dim strDir As String = Path.Combine(Work, "Patch")
+    ''' <summary>Writes the stand-in installers into Work/folder and keeps only those named.</summary>
+    Protected Function PatchFolder(ByVal folder As String, ByVal ParamArray names() As String) As String
+        Dim strDir As String = Path.Combine(Work, folder)
         Process.Start("sh", """" & Path.Combine(Stubs, "make-patches.sh") & """ """ & strDir & """").WaitForExit()
         For Each strFile As String In Directory.GetFiles(strDir)
             If Array.IndexOf(names, Path.GetFileName(strFile)) < 0 Then File.Delete(strFile)

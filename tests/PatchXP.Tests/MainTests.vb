@@ -7,7 +7,7 @@ Imports Patch_XP
     Inherits FormTest
 
     <Test> Public Sub FirstStartWritesDefaultsAndListsInstallersOfExactSize()
-        Dim strDir As String = PatchFolder("WindowsXP-KB885836-x86-ITA.exe", "WindowsXP-KB896423-x86-ITA.exe", "WindowsXP-KB873339-x86-ITA.exe")
+        Dim strDir As String = PatchFolder("Patch", "WindowsXP-KB885836-x86-ITA.exe", "WindowsXP-KB896423-x86-ITA.exe", "WindowsXP-KB873339-x86-ITA.exe")
         Using fs As New FileStream(Path.Combine(strDir, "WindowsXP-KB873339-x86-ITA.exe"), FileMode.Open)
             fs.SetLength(fs.Length - 1)
         End Using
@@ -33,7 +33,7 @@ Imports Patch_XP
 
     <Test> Public Sub OtherWindowsDisablesVerifyAndInstall()
         Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows NT\CurrentVersion", True).SetValue("ProductName", "Microsoft Windows 2000")
-        PatchFolder("WindowsXP-KB896423-x86-ITA.exe")
+        PatchFolder("Patch", "WindowsXP-KB896423-x86-ITA.exe")
         OpenMain()
 
         Assert.That(Main.lblVerify.Text, Does.StartWith("Il programma è utilizzabile unicamente"))
