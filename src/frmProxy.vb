@@ -37,7 +37,7 @@ Public Class frmProxy
         End If
 
         Chiavatemp = Registry.LocalMachine.OpenSubKey("Software", True)
-        chiave = Chiavatemp.OpenSubKey("PatchIlSoftware", True)
+        chiave = Chiavatemp.OpenSubKey("PatchRalraRo", True)
         ' The load step compares these strings exactly, "Personalizzato" and "Sì", so the text
         ' written here must match.
         chiave.SetValue("Autenticazione", Autenticazione)
@@ -58,7 +58,7 @@ Public Class frmProxy
         Dim uso, autenticazione As String
 
         chiavetemp = Registry.LocalMachine.OpenSubKey("Software", True)
-        chiave = chiavetemp.OpenSubKey("PatchIlSoftware")
+        chiave = chiavetemp.OpenSubKey("PatchRalraRo")
 
         uso = CStr(chiave.GetValue("Utilizzo Proxy"))
         ' A missing value reads as an empty string, so anything but "Personalizzato" means no

@@ -56,15 +56,27 @@ Public MustInherit Class FormTest
         Return Main
     End Function
 
-    ''' <summary>Clicks the button; each modal form that opens meanwhile is handed to answer.</summary>
+    ''' <summary>
+    ''' Clicks the button; each modal form that opens meanwhile is handed to answer, posted to the
+    ''' message loop so that the timer can also answer the dialogs that the answer itself opens.
+    ''' </summary>
     Protected Sub ClickAnswering(ByVal target As Button, ByVal answer As Action(Of Form))
         Dim seen As New List(Of Form)
+        Dim failure As Exception = Nothing
+        Dim safe As Action(Of Form) = Sub(f)
+                                          Try
+                                              answer(f)
+                                          Catch ex As Exception
+                                              failure = ex
+                                              f.Close()
+                                          End Try
+                                      End Sub
         Dim tmr As New Timer With {.Interval = 150}
         AddHandler tmr.Tick, Sub()
                                  For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                      If f.Modal AndAlso f.Visible AndAlso Not seen.Contains(f) Then
                                          seen.Add(f)
-                                         answer(f)
+                                         f.BeginInvoke(safe, f)
                                      End If
                                  Next
                              End Sub
@@ -75,6 +87,7 @@ Public MustInherit Class FormTest
             tmr.Stop()
             tmr.Dispose()
         End Try
+        If failure IsNot Nothing Then Throw New Exception("answering a dialog failed", failure)
     End Sub
 
     ''' <summary>Answers a message box with OK or No, keeping its text in Messages.</summary>
