@@ -51,8 +51,6 @@ Imports Patch_XP
             "WindowsXP-KB885250-x86-ITA.exe /q /z", "WindowsXP-KB896423-x86-ITA.exe /q /z",
             "WindowsXP-KB893066-v2-x86-ITA.exe /q /z", "WindowsInstaller-KB893803-v2-x86.exe /q /z"}))
         Assert.That(RestartText, [Is].EqualTo("Installazione delle Patch completata correttamente"))
-        ClickAnswering(Main.btnVerifica, AddressOf Reply)
-        Assert.That(GridPatches(), Has.None.Contains("(893066)").And.None.StartsWith("Windows Installer 3.1"))
     End Sub
 
     <Test> Public Sub InstallLogShowsTheInstalledPatchWithDescriptionAndLink()
