@@ -8,7 +8,7 @@ dotnet build "$root/stubs/PatchServer/PatchServer.vbproj" -v q -nologo
 dotnet build "$root/tests/PatchXP.Tests/PatchXP.Tests.vbproj" -v q -nologo
 scratch=$(mktemp -d /tmp/patchxp-tests.XXXXXX)
 cp -r "$root/stubs/registry" "$scratch/registry"
-export MONO_REGISTRY_PATH="$scratch/registry" MONO_IOMAP=all PATH="$root/stubs/bin:$PATH"
+export MONO_REGISTRY_PATH="$scratch/registry" MONO_IOMAP=all PATH="$root/stubs/bin:$PATH" TMPDIR="$scratch"
 cd "$scratch"
 set +e
 xvfb-run -a mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/nunit.consolerunner/3.16.3/tools/nunit3-console.exe" \
