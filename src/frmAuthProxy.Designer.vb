@@ -17,52 +17,34 @@ Partial Public Class frmAuthProxy
     'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
     'Può essere modificata in Progettazione Windows Form.
     'Non modificarla mediante l'editor del codice.
-    Friend WithEvents lblUserName As System.Windows.Forms.Label
     Friend WithEvents txtUserName As System.Windows.Forms.TextBox
-    Friend WithEvents lblPassword As System.Windows.Forms.Label
     Friend WithEvents txtPassword As System.Windows.Forms.TextBox
     Friend WithEvents btnOK As System.Windows.Forms.Button
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.lblUserName = New System.Windows.Forms.Label
         Me.txtUserName = New System.Windows.Forms.TextBox
-        Me.lblPassword = New System.Windows.Forms.Label
         Me.txtPassword = New System.Windows.Forms.TextBox
         Me.btnOK = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
-        'lblUserName
-        '
-        Me.lblUserName.Location = New System.Drawing.Point(16, 19)
-        Me.lblUserName.Name = "lblUserName"
-        Me.lblUserName.Size = New System.Drawing.Size(72, 16)
-        Me.lblUserName.Text = "UserName:"
-        '
         'txtUserName
         '
-        Me.txtUserName.Location = New System.Drawing.Point(96, 16)
+        Me.txtUserName.Location = New System.Drawing.Point(16, 16)
         Me.txtUserName.Name = "txtUserName"
-        Me.txtUserName.Size = New System.Drawing.Size(160, 21)
+        Me.txtUserName.Size = New System.Drawing.Size(220, 21)
         Me.txtUserName.TabIndex = 0
-        '
-        'lblPassword
-        '
-        Me.lblPassword.Location = New System.Drawing.Point(16, 51)
-        Me.lblPassword.Name = "lblPassword"
-        Me.lblPassword.Size = New System.Drawing.Size(72, 16)
-        Me.lblPassword.Text = "Password:"
         '
         'txtPassword
         '
-        Me.txtPassword.Location = New System.Drawing.Point(96, 48)
+        Me.txtPassword.Location = New System.Drawing.Point(16, 48)
         Me.txtPassword.Name = "txtPassword"
         Me.txtPassword.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
-        Me.txtPassword.Size = New System.Drawing.Size(160, 21)
+        Me.txtPassword.Size = New System.Drawing.Size(220, 21)
         Me.txtPassword.TabIndex = 1
         '
         'btnOK
         '
         Me.btnOK.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me.btnOK.Location = New System.Drawing.Point(96, 84)
+        Me.btnOK.Location = New System.Drawing.Point(76, 84)
         Me.btnOK.Name = "btnOK"
         Me.btnOK.Size = New System.Drawing.Size(100, 23)
         Me.btnOK.TabIndex = 2
@@ -72,12 +54,10 @@ Partial Public Class frmAuthProxy
         '
         Me.AcceptButton = Me.btnOK
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 14)
-        Me.ClientSize = New System.Drawing.Size(280, 124)
+        Me.ClientSize = New System.Drawing.Size(252, 124)
         Me.Controls.Add(Me.btnOK)
         Me.Controls.Add(Me.txtPassword)
-        Me.Controls.Add(Me.lblPassword)
         Me.Controls.Add(Me.txtUserName)
-        Me.Controls.Add(Me.lblUserName)
         Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.MaximizeBox = False
@@ -85,7 +65,7 @@ Partial Public Class frmAuthProxy
         Me.Name = "frmAuthProxy"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Autenticazione Proxy"
+        Me.Text = "UserName e Password del Proxy"
         Me.ResumeLayout(False)
 
     End Sub
