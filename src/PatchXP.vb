@@ -215,6 +215,10 @@ Public Class PatchXP
 
             Return True
         Else
+            regCurrentVersion.Close()
+            regNT.Close()
+            regMicrosoft.Close()
+            regService.Close()
 
             Return False
         End If
@@ -236,7 +240,10 @@ Public Class PatchXP
 
             Return True
         Else
-
+            regCurrentVersion.Close()
+            regNT.Close()
+            regMicrosoft.Close()
+            regService.Close()
         End If
 
 
@@ -256,6 +263,7 @@ Public Class PatchXP
             regWinXP = regUpdates.OpenSubKey("Windows XP")
 
             Dim strName As String = CType(regWinXP.GetValue("Value"), String)
+            regWinXP.Close()
 
         Catch ex As Exception
             regUpdates.Close()
@@ -279,7 +287,7 @@ Public Class PatchXP
 
             Return True
         Finally
-            regSP3.Close()
+            If Not regSP3 Is Nothing Then regSP3.Close()
             regWinXP.Close()
             regUpdates.Close()
             regMicrosoft.Close()
@@ -334,12 +342,15 @@ Public Class PatchXP
                             intTotalPatch += 1
                         End If
                     End If
+                    regSubKey.Close()
                 Next
 
             Catch ex As Exception
                 MsgBox("Si è verificato il seguente errore: " & ex.Message, MsgBoxStyle.Critical, "Errore")
 
             End Try
+            regPatch.Close()
+            regService.Close()
 
         End If
 

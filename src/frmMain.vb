@@ -62,7 +62,7 @@ Public Class frmMain
             Dim strReg As String = CStr(Keyz.GetValue("LastUpdate"))
             strRegPath = CStr(Keyz.GetValue("Path"))
         Catch ex As Exception
-            regHKCU.CreateSubKey("PatchRalraRo")
+            regHKCU.CreateSubKey("PatchRalraRo").Close()
             Keyz = regHKCU.OpenSubKey("PatchRalraRo", True)
             Keyz.SetValue("LastUpdate", "28/08/2005")
             ' Total is stored as a string and read back with CInt. It counts the numbered subkeys
@@ -74,6 +74,7 @@ Public Class frmMain
             strRegPath = Environment.CurrentDirectory.ToString & "\Patch\"
         End Try
 
+        Keyz.Close()
         Try
             Keyz = regHKCU.OpenSubKey("PatchRalraRo", True)
             Dim strProxy As String = CStr(Keyz.GetValue("Proxy"))
@@ -82,6 +83,7 @@ Public Class frmMain
             ' writes all four proxy defaults.
             Keyz.SetValue("Proxy", strProxy)
         Catch ex As Exception
+            Keyz.Close()
             Keyz = regHKCU.OpenSubKey("PatchRalraRo", True)
             Keyz.SetValue("Autenticazione", "No")
             Keyz.SetValue("Porta", "")
@@ -200,6 +202,10 @@ Public Class frmMain
             ' Nothing in this form re-enables btnVerifica after this point, so verification stays
             ' off until the form is loaded again.
             btnVerifica.Enabled = False
+            If dropPatch.Items.Count > 0 Then
+                dropPatch.Enabled = True
+            End If
+            chkPatch.Enabled = True
             MenuEnabled(True)
             grpInstall.Enabled = True
             btnAbout.Enabled = True
@@ -279,6 +285,9 @@ Public Class frmMain
                     End If
                 Next
 
+            Else
+                RegLocUsr.Close()
+                RegLocMac.Close()
             End If
 
             ' KB893066 and KB893803v2 are checked on every run, whatever the checkbox state, and
@@ -349,6 +358,8 @@ Public Class frmMain
                 btnMS.Enabled = False
                 btnDownload.Enabled = False
                 btnReportVerify.Enabled = True
+                mnuMS.Enabled = False
+                mnuDownload.Enabled = False
             Else
                 lblVerify.ForeColor = Color.Red
                 lblVerify.Text = "Clicca sula riga, quindi sul bottone MS-Bulletin per la pagina Web dell'aggiornamento; sul bottone Download per scaricare la Patch"
@@ -443,6 +454,8 @@ Public Class frmMain
                 Application.DoEvents()
                 System.Threading.Thread.Sleep(100)
             Loop
+            ' 3010 is the installer's "done, restart needed"; any other non-zero code is a failure.
+            If HotFix.ExitCode <> 0 And HotFix.ExitCode <> 3010 Then Throw New Exception("installazione di " & strPatch & " non riuscita (codice " & HotFix.ExitCode & ")")
             prbPatch.Value = 10
             LogInstall.WriteInstall(strPatch, CStr(Patch.arrDescrizioneOk(dropPatch.SelectedIndex)), CStr(Patch.arrLinkNew(dropPatch.SelectedIndex)))
             LogInstall.WriteLine("----------------------------")
@@ -535,6 +548,7 @@ Public Class frmMain
                     Application.DoEvents()
                     System.Threading.Thread.Sleep(100)
                 Loop
+                If HotFix.ExitCode <> 0 And HotFix.ExitCode <> 3010 Then Throw New Exception("installazione di " & strPatch & " non riuscita (codice " & HotFix.ExitCode & ")")
                 ' On the first patch the bar still holds the starting 3, so it is set to inte and
                 ' not incremented. With 4 patches the values go 10, 20, 30, 40 and end exactly at
                 ' Maximum.
@@ -635,6 +649,8 @@ Public Class frmMain
         ' Reads Path from the registry, not from strRegPath. strRegPath is set only at load, while
         ' btnSfoglia_Click stores a new folder only in the registry.
         Dim strPath As String = CStr(Keyz.GetValue("Path"))
+        Keyz.Close()
+        regHKCU.Close()
 
         dropPatch.Text = ""
         lblDescrizione.Text = ""

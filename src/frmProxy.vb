@@ -44,6 +44,8 @@ Public Class frmProxy
         chiave.SetValue("Proxy", Proxy)
         chiave.SetValue("Porta", Porta)
         chiave.SetValue("Utilizzo Proxy", Uso)
+        chiave.Close()
+        Chiavatemp.Close()
 
         Me.Close()
 

@@ -51,6 +51,8 @@ Public Class frmUpdate
 		strUseAuth = regKey2.GetValue("Autenticazione")
 		strProxyPort = regKey2.GetValue("Proxy")
 		strPortNumber = regKey2.GetValue("Porta")
+		regKey2.Close()
+		regKey1.Close()
 
 		strProxyPort = strProxyPort & ":" & strPortNumber
 
@@ -144,6 +146,7 @@ Public Class frmUpdate
 
 
 		Catch objException As Exception
+			If Not wResponse Is Nothing Then wResponse.Close()
 			If objException.Message = "Connessione sottostante chiusa: Impossibile effettuare la connessione al server remoto.." Then
 				MsgBox("Errore nella connessione con il Server...     ", MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly, " Errore connessione")
 			Else
@@ -193,7 +196,7 @@ Public Class frmUpdate
 			Try
 				' CREO SOTTOCHIAVI NEL REGISTRO
 				For n = 1 To i
-					regKey2.CreateSubKey(n)
+					regKey2.CreateSubKey(n).Close()
 				Next
 			Catch x As Exception
 				MsgBox("Si è verificato il seguente errore: " + x.Message, MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Errore")
@@ -276,6 +279,7 @@ Public Class frmUpdate
 			'CHIUSURA CHIAVE DI REGISTRO
 
 		Catch objException As Exception
+			If Not wResponse Is Nothing Then wResponse.Close()
 			If objException.Message = "Connessione sottostante chiusa: Impossibile effettuare la connessione al server remoto.." Then
 				MsgBox("Errore nella connessione con il Server...     ", MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly, " Errore connessione")
 			Else
@@ -292,7 +296,14 @@ Public Class frmUpdate
 			If Not regTmpKeyWrite Is Nothing Then regTmpKeyWrite.Close()
 			regKey2.Close()
 			regKey1.Close()
+			prbPatch.Value = prbPatch.Maximum
+			lblStatus.ForeColor = Color.Red
+			lblStatus.Text = "Update fallito!!"
+			btnAnnulla.Enabled = True
+			btnProxy.Enabled = True
+			btnDownload.Enabled = True
 			btnAnnulla.Focus()
+			Exit Sub
 		End Try
 
 		' TAG FILE
@@ -341,6 +352,7 @@ Public Class frmUpdate
 			ReceiveStream.Close()
 			xmlReceive.Close()
 		Catch objException As Exception
+			If Not wResponse Is Nothing Then wResponse.Close()
 			If objException.Message = "Connessione sottostante chiusa: Impossibile effettuare la connessione al server remoto.." Then
 				MsgBox("Errore nella connessione con il Server...     ", MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly, " Errore connessione")
 			Else
@@ -354,10 +366,17 @@ Public Class frmUpdate
 					End If
 				End If
 			End If
+			prbPatch.Value = prbPatch.Maximum
+			lblStatus.ForeColor = Color.Red
+			lblStatus.Text = "Update fallito!!"
+			btnAnnulla.Enabled = True
+			btnProxy.Enabled = True
+			btnDownload.Enabled = True
 			btnAnnulla.Focus()
 			If Not regTmpKeyWrite Is Nothing Then regTmpKeyWrite.Close()
 			regKey2.Close()
 			regKey1.Close()
+			Exit Sub
 		End Try
 
 		' TAG DIMENSION
@@ -406,6 +425,7 @@ Public Class frmUpdate
 			ReceiveStream.Close()
 			xmlReceive.Close()
 		Catch objException As Exception
+			If Not wResponse Is Nothing Then wResponse.Close()
 			If objException.Message = "Connessione sottostante chiusa: Impossibile effettuare la connessione al server remoto.." Then
 				MsgBox("Errore nella connessione con il Server...     ", MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly, " Errore connessione")
 			Else
@@ -419,10 +439,17 @@ Public Class frmUpdate
 					End If
 				End If
 			End If
+			prbPatch.Value = prbPatch.Maximum
+			lblStatus.ForeColor = Color.Red
+			lblStatus.Text = "Update fallito!!"
+			btnAnnulla.Enabled = True
+			btnProxy.Enabled = True
+			btnDownload.Enabled = True
 			btnAnnulla.Focus()
 			If Not regTmpKeyWrite Is Nothing Then regTmpKeyWrite.Close()
 			regKey2.Close()
 			regKey1.Close()
+			Exit Sub
 		End Try
 
 		' TAG DESCRIPTION
@@ -471,6 +498,7 @@ Public Class frmUpdate
 			ReceiveStream.Close()
 			xmlReceive.Close()
 		Catch objException As Exception
+			If Not wResponse Is Nothing Then wResponse.Close()
 			If objException.Message = "Connessione sottostante chiusa: Impossibile effettuare la connessione al server remoto.." Then
 				MsgBox("Errore nella connessione con il Server...     ", MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly, " Errore connessione")
 			Else
@@ -484,10 +512,17 @@ Public Class frmUpdate
 					End If
 				End If
 			End If
+			prbPatch.Value = prbPatch.Maximum
+			lblStatus.ForeColor = Color.Red
+			lblStatus.Text = "Update fallito!!"
+			btnAnnulla.Enabled = True
+			btnProxy.Enabled = True
+			btnDownload.Enabled = True
 			btnAnnulla.Focus()
 			If Not regTmpKeyWrite Is Nothing Then regTmpKeyWrite.Close()
 			regKey2.Close()
 			regKey1.Close()
+			Exit Sub
 		End Try
 
 		' TAG LINK
@@ -535,6 +570,7 @@ Public Class frmUpdate
 			ReceiveStream.Close()
 			xmlReceive.Close()
 		Catch objException As Exception
+			If Not wResponse Is Nothing Then wResponse.Close()
 			If objException.Message = "Connessione sottostante chiusa: Impossibile effettuare la connessione al server remoto.." Then
 				MsgBox("Errore nella connessione con il Server...     ", MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly, " Errore connessione")
 			Else
@@ -548,10 +584,17 @@ Public Class frmUpdate
 					End If
 				End If
 			End If
+			prbPatch.Value = prbPatch.Maximum
+			lblStatus.ForeColor = Color.Red
+			lblStatus.Text = "Update fallito!!"
+			btnAnnulla.Enabled = True
+			btnProxy.Enabled = True
+			btnDownload.Enabled = True
 			btnAnnulla.Focus()
 			If Not regTmpKeyWrite Is Nothing Then regTmpKeyWrite.Close()
 			regKey2.Close()
 			regKey1.Close()
+			Exit Sub
 		End Try
 
 		' TAG DOWNLOAD
@@ -619,6 +662,7 @@ Public Class frmUpdate
 			btnAnnulla.Focus()
 
 		Catch objException As Exception
+			If Not wResponse Is Nothing Then wResponse.Close()
 			If objException.Message = "Connessione sottostante chiusa: Impossibile effettuare la connessione al server remoto.." Then
 				MsgBox("Errore nella connessione con il Server...     ", MsgBoxStyle.Exclamation + MsgBoxStyle.OKOnly, " Errore connessione")
 			Else
@@ -641,6 +685,7 @@ Public Class frmUpdate
 			btnAnnulla.Focus()
 		End Try
 
+		regKey2.Close()
 		regKey1.Close()
 		btnAnnulla.Enabled = True
 		btnProxy.Enabled = True
@@ -659,6 +704,8 @@ Public Class frmUpdate
 			regKey2 = regKey1.OpenSubKey("PatchRalraRo")
 			Dim strLastUpdate As String = regKey2.GetValue("LastUpdate")
 			lblLastUpdate.Text = strLastUpdate
+			regKey2.Close()
+			regKey1.Close()
 
 		Catch msgerrore As Exception
 			MsgBox("Si è verificato il seguente errore: " + msgerrore.Message, MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Errore")

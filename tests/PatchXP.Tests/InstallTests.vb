@@ -32,6 +32,22 @@ Imports Patch_XP
         Assert.That(GridPatches(), Has.None.EndsWith("(896423)").And.Some.EndsWith("(890046)"))
     End Sub
 
+    <Test> Public Sub FailingInstallerIsReportedAndNoRestartIsOffered()
+        Dim strDir As String = PatchFolder("Patch", "WindowsXP-KB890046-x86-ITA.exe", "WindowsXP-KB896423-x86-ITA.exe")
+        Dim strFailing As String = Path.Combine(strDir, "WindowsXP-KB896423-x86-ITA.exe")
+        File.WriteAllText(strFailing, "#!/bin/sh" & vbLf & "exit 1" & vbLf)
+        Using fs As New FileStream(strFailing, FileMode.Open)
+            fs.SetLength(569072)
+        End Using
+        OpenMain()
+        InstallSelected("KB896423 - MS05-043", AddressOf Reply)
+        ClickAnswering(Main.btnTutte, AddressOf Reply)
+
+        Assert.That(RestartText, [Is].Null)
+        Assert.That(Messages, Has.Count.EqualTo(2).And.All.Contains("KB896423 - MS05-043 non riuscita"))
+        Assert.That(Log(), [Is].EqualTo("WindowsXP-KB890046-x86-ITA.exe /q /z" & vbLf))
+    End Sub
+
     <Test> Public Sub InstallWithNothingSelectedAsksForAPatchAndRunsNothing()
         PatchFolder("Patch", "WindowsXP-KB896423-x86-ITA.exe")
         OpenMain()

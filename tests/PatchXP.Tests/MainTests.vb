@@ -61,6 +61,31 @@ Imports Patch_XP
         Assert.That(report, Does.Contain("Patch KB896423 mancante").And.Contains("Patch KB893803v2 mancante").And.Not.Contains("KB885836"))
     End Sub
 
+    <Test> Public Sub VerifyWithNoHotfixKeyListsEveryPatch()
+        Registry.LocalMachine.OpenSubKey("Software", True).DeleteSubKeyTree("Microsoft\Updates\Windows XP\SP3")
+        OpenMain()
+        ClickAnswering(Main.btnVerifica, AddressOf Reply)
+
+        Assert.That(GridPatches().Count, [Is].EqualTo(18 + 2))
+        Assert.That(Messages, [Is].Empty)
+    End Sub
+
+    <Test> Public Sub VerifyWithNothingMissingTurnsBulletinAndDownloadOff()
+        OpenMain()
+        ClickAnswering(Main.btnVerifica, AddressOf Reply)
+        Dim sp3 As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Updates\Windows XP\SP3", True)
+        For Each strFile As String In (New Patch_XP.PatchXP).arrKBFile
+            sp3.CreateSubKey(strFile.Substring(10, 8))
+        Next
+        sp3.CreateSubKey("KB893066")
+        sp3.CreateSubKey("KB893803v2")
+        ClickAnswering(Main.btnVerifica, AddressOf Reply)
+
+        Assert.That(GridPatches(), [Is].Empty)
+        Assert.That(Main.lblVerify.Text, [Is].EqualTo("Nessuna Patch mancante in questo Sistema"))
+        Assert.That({Main.btnMS.Enabled, Main.btnDownload.Enabled, Main.mnuMS.Enabled, Main.mnuDownload.Enabled}, Has.All.False)
+    End Sub
+
     <Test> Public Sub VerifyWithBoxClearedAddsOptionalPatchesAndUpdateEntries()
         Dim sub1 As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\PatchRalraRo\1")
         sub1.SetValue("name", "KB905414 - MS05-045")
@@ -81,6 +106,7 @@ Imports Patch_XP
 
     <Test> Public Sub VerifyWithoutServicePack2StopsAndDisablesVerify()
         Registry.LocalMachine.OpenSubKey("Software\Microsoft\Windows NT\CurrentVersion", True).SetValue("CSDVersion", "Service Pack 1")
+        PatchFolder("Patch", "WindowsXP-KB896423-x86-ITA.exe")
         OpenMain()
         ClickAnswering(Main.btnVerifica, AddressOf Reply)
 
@@ -88,6 +114,7 @@ Imports Patch_XP
         Assert.That(GridPatches(), [Is].Empty)
         Assert.That(Main.btnVerifica.Enabled, [Is].False)
         Assert.That(Main.btnUpdate.Enabled, [Is].True)
+        Assert.That(Main.dropPatch.Enabled AndAlso Main.chkPatch.Enabled, [Is].True)
     End Sub
 
     <Test> Public Sub AboutOpensSplashWithCloseButton()

@@ -38,6 +38,30 @@ Imports Patch_XP
         Next
     End Function
 
+    ''' <summary>A server that answers the first request with the stand-in's list and each later one with 500; returns its port.</summary>
+    Private Function StartServerFailingAfterFirst() As Integer
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim body() As Byte = File.ReadAllBytes(Path.Combine(Stubs, "PatchServer/servizi/patch/patch.xml"))
+        Dim serve As New Threading.Thread(Sub()
+                                              Dim strStatus As String = "200 OK"
+                                              Do
+                                                  Using client As TcpClient = listener.AcceptTcpClient()
+                                                      Dim stream As NetworkStream = client.GetStream()
+                                                      Dim reader As New StreamReader(stream)
+                                                      Do While reader.ReadLine() <> ""
+                                                      Loop
+                                                      Dim head() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.0 " & strStatus & vbCrLf & "Content-Length: " & body.Length & vbCrLf & vbCrLf)
+                                                      stream.Write(head, 0, head.Length)
+                                                      stream.Write(body, 0, body.Length)
+                                                  End Using
+                                                  strStatus = "500 Errore"
+                                              Loop
+                                          End Sub) With {.IsBackground = True}
+        serve.Start()
+        Return CType(listener.LocalEndpoint, IPEndPoint).Port
+    End Function
+
     <TearDown> Public Sub StopServer()
         If Server IsNot Nothing AndAlso Not Server.HasExited Then Server.Kill()
         Server = Nothing
@@ -99,6 +123,15 @@ Imports Patch_XP
         Assert.That(Messages.Single(), Does.StartWith("Si è verificato il seguente errore"))
         Assert.That(PatchSetting("Total"), [Is].EqualTo("0"))
         Assert.That(PatchSetting("LastUpdate"), [Is].EqualTo("28/08/2005"))
+    End Sub
+
+    <Test> Public Sub ServerFailingAfterTheCountStopsAtTheFirstError()
+        OpenMain()
+        UseProxy(StartServerFailingAfterFirst(), "No")
+        ClickAnswering(Main.btnUpdate, AddressOf Download)
+
+        Assert.That(Status, [Is].EqualTo("Update fallito!!"))
+        Assert.That(Messages.Single(), Does.StartWith("Si è verificato il seguente errore"))
     End Sub
 
     <Test> Public Sub ProxyWindowSavesItsSettingsAndShowsThemAgain()
