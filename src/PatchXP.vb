@@ -1,7 +1,5 @@
 Option Explicit On 
-Imports System.string
 Imports Microsoft.Win32
-Imports System.Security.Permissions
 Imports System.IO
 
 Public Class PatchXP
@@ -88,24 +86,24 @@ Public Class PatchXP
       "http://download.microsoft.com/download/1/3/6/136cc78b-09d3-4b47-9157-b62558c01a99/WindowsXP-KB899587-x86-ITA.exe", _
       "http://download.microsoft.com/download/2/7/b/27bf7ce7-b7f4-4d98-bb56-70dffccb4626/WindowsXP-KB896423-x86-ITA.exe"}
 
-    Private arrDimension() As Long = New Long() {CLng("534248"), _
-      CLng("617192"), _
-      CLng("3111144"), _
-      CLng("401128"), _
-      CLng("791784"), _
-      CLng("410344"), _
-      CLng("373992"), _
-      CLng("6105840"), _
-      CLng("1044208"), _
-      CLng("725744"), _
-      CLng("528624"), _
-      CLng("530672"), _
-      CLng("631024"), _
-      CLng("500464"), _
-      CLng("696560"), _
-      CLng("589040"), _
-      CLng("743152"), _
-      CLng("569072")}
+    Private arrDimension() As Long = New Long() {534248, _
+      617192, _
+      3111144, _
+      401128, _
+      791784, _
+      410344, _
+      373992, _
+      6105840, _
+      1044208, _
+      725744, _
+      528624, _
+      530672, _
+      631024, _
+      500464, _
+      696560, _
+      589040, _
+      743152, _
+      569072}
 
     Public Sub LoadArrayList(ByVal strPath As String)
         arrFileOk.Clear()
@@ -154,7 +152,7 @@ Public Class PatchXP
 
                 fi = New FileInfo(strFile)
 
-                If fi.Length = "796400" Then
+                If fi.Length = 796400 Then
 
                     arrFileOk.Insert(intNew, strPath & "WindowsXP-KB893066-v2-x86-ITA.exe")
                     arrFileDrop.Insert(intNew, "KB893066-v2 - MS05-019")
@@ -179,7 +177,7 @@ Public Class PatchXP
 
                 fi = New FileInfo(strFile)
 
-                If fi.Length = "2584848" Then
+                If fi.Length = 2584848 Then
 
                     arrFileOk.Insert(intNew, strPath & "WindowsInstaller-KB893803-v2-x86.exe")
                     arrFileDrop.Insert(intNew, "KB893803-v2")
@@ -306,21 +304,12 @@ Public Class PatchXP
             regService.Close()
 
         Else
-            Dim lstFile As ArrayList
-            Dim lstFileName As ArrayList
-            Dim lstDescription As ArrayList
-            Dim lstLink As ArrayList
             Dim i As Integer
             Dim regSubKey As RegistryKey
             Dim strNameFile, path As String
             Dim fi As FileInfo
 
             Try
-                lstFileName = New ArrayList
-                lstDescription = New ArrayList
-                lstFile = New ArrayList
-                lstLink = New ArrayList
-                Dim obj As New PatchXP
                 path = CType(regPatch.GetValue("Path"), String)
 
                 For i = 1 To CType(strTotal, Integer)
