@@ -198,8 +198,8 @@ Public Class PatchXP
     End Sub
 
     Public Function ServicePack2() As Boolean
-        Dim regService As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
-        Dim regMicrosoft As RegistryKey = regService.OpenSubKey("Microsoft")
+        Dim regSoftware As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
+        Dim regMicrosoft As RegistryKey = regSoftware.OpenSubKey("Microsoft")
         Dim regNT As RegistryKey = regMicrosoft.OpenSubKey("Windows NT")
         Dim regCurrentVersion As RegistryKey = regNT.OpenSubKey("CurrentVersion")
 
@@ -209,22 +209,22 @@ Public Class PatchXP
             regCurrentVersion.Close()
             regNT.Close()
             regMicrosoft.Close()
-            regService.Close()
+            regSoftware.Close()
 
             Return True
         Else
             regCurrentVersion.Close()
             regNT.Close()
             regMicrosoft.Close()
-            regService.Close()
+            regSoftware.Close()
 
             Return False
         End If
     End Function
 
     Public Function WindowsXP() As Boolean
-        Dim regService As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
-        Dim regMicrosoft As RegistryKey = regService.OpenSubKey("Microsoft")
+        Dim regSoftware As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
+        Dim regMicrosoft As RegistryKey = regSoftware.OpenSubKey("Microsoft")
         Dim regNT As RegistryKey = regMicrosoft.OpenSubKey("Windows NT")
         Dim regCurrentVersion As RegistryKey = regNT.OpenSubKey("CurrentVersion")
 
@@ -234,22 +234,22 @@ Public Class PatchXP
             regCurrentVersion.Close()
             regNT.Close()
             regMicrosoft.Close()
-            regService.Close()
+            regSoftware.Close()
 
             Return True
         Else
             regCurrentVersion.Close()
             regNT.Close()
             regMicrosoft.Close()
-            regService.Close()
+            regSoftware.Close()
         End If
 
 
     End Function
 
     Public Function MissingKB(ByVal strKB As String) As Boolean
-        Dim regService As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
-        Dim regMicrosoft As RegistryKey = regService.OpenSubKey("Microsoft")
+        Dim regSoftware As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
+        Dim regMicrosoft As RegistryKey = regSoftware.OpenSubKey("Microsoft")
 
 
         Dim regUpdates As RegistryKey = regMicrosoft.OpenSubKey("Updates")
@@ -289,19 +289,19 @@ Public Class PatchXP
             regWinXP.Close()
             regUpdates.Close()
             regMicrosoft.Close()
-            regService.Close()
+            regSoftware.Close()
         End Try
 
     End Function
 
     Public Sub UpdateArrayList() 'Funzione da eseguire quando la patch è già stata scaricata, riempie gli array
-        Dim regService As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
-        Dim regPatch As RegistryKey = regService.OpenSubKey("PatchRalraRo")
+        Dim regSoftware As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
+        Dim regPatch As RegistryKey = regSoftware.OpenSubKey("PatchRalraRo")
         Dim strTotal As String = CType(regPatch.GetValue("Total"), String)
 
         If CDbl(strTotal) < 1 Then
             regPatch.Close()
-            regService.Close()
+            regSoftware.Close()
 
         Else
             Dim i As Integer
@@ -339,7 +339,7 @@ Public Class PatchXP
 
             End Try
             regPatch.Close()
-            regService.Close()
+            regSoftware.Close()
 
         End If
 

@@ -51,48 +51,48 @@ Public Class frmMain
 
         'Verifica la presenza del Registro di sistema. 
         'Se non lo trova lo crea con alcune voci di base
-        Dim regHKCU As RegistryKey = Registry.LocalMachine.OpenSubKey("Software", True)
-        Dim Keyz As RegistryKey
+        Dim regSoftware As RegistryKey = Registry.LocalMachine.OpenSubKey("Software", True)
+        Dim regPatch As RegistryKey
         Try
-            Keyz = regHKCU.OpenSubKey("PatchRalraRo")
+            regPatch = regSoftware.OpenSubKey("PatchRalraRo")
             ' When the settings key is missing, OpenSubKey returns Nothing and this read throws,
             ' which is how the Catch below knows to create the key with its defaults. The writable
             ' open of HKLM\Software needs write access to that hive.
-            intRegTotal = CInt(Keyz.GetValue("Total"))
-            Dim strReg As String = CStr(Keyz.GetValue("LastUpdate"))
-            strRegPath = CStr(Keyz.GetValue("Path"))
+            intRegTotal = CInt(regPatch.GetValue("Total"))
+            Dim strReg As String = CStr(regPatch.GetValue("LastUpdate"))
+            strRegPath = CStr(regPatch.GetValue("Path"))
         Catch ex As Exception
-            regHKCU.CreateSubKey("PatchRalraRo").Close()
-            Keyz = regHKCU.OpenSubKey("PatchRalraRo", True)
-            Keyz.SetValue("LastUpdate", "28/08/2005")
+            regSoftware.CreateSubKey("PatchRalraRo").Close()
+            regPatch = regSoftware.OpenSubKey("PatchRalraRo", True)
+            regPatch.SetValue("LastUpdate", "28/08/2005")
             ' Total is stored as a string and read back with CInt. It counts the numbered subkeys
             ' 1..Total that btnVerifica_Click reads.
-            Keyz.SetValue("Total", "0")
+            regPatch.SetValue("Total", "0")
             ' Paths written by this form end with a backslash. btnSfoglia_Click keeps the same
             ' form, and PatchFound shows the path as it is stored.
-            Keyz.SetValue("Path", Environment.CurrentDirectory.ToString & "\Patch\")
+            regPatch.SetValue("Path", Environment.CurrentDirectory.ToString & "\Patch\")
             strRegPath = Environment.CurrentDirectory.ToString & "\Patch\"
         End Try
 
-        Keyz.Close()
+        regPatch.Close()
         Try
-            Keyz = regHKCU.OpenSubKey("PatchRalraRo", True)
-            Dim strProxy As String = CStr(Keyz.GetValue("Proxy"))
+            regPatch = regSoftware.OpenSubKey("PatchRalraRo", True)
+            Dim strProxy As String = CStr(regPatch.GetValue("Proxy"))
             ' The existing Proxy value is written back only as a presence test. If Proxy is
             ' missing, GetValue returns Nothing, SetValue rejects a null value, and the Catch
             ' writes all four proxy defaults.
-            Keyz.SetValue("Proxy", strProxy)
+            regPatch.SetValue("Proxy", strProxy)
         Catch ex As Exception
-            Keyz.Close()
-            Keyz = regHKCU.OpenSubKey("PatchRalraRo", True)
-            Keyz.SetValue("Autenticazione", "No")
-            Keyz.SetValue("Porta", "")
-            Keyz.SetValue("Proxy", "")
-            Keyz.SetValue("Utilizzo Proxy", "Nessuno")
+            regPatch.Close()
+            regPatch = regSoftware.OpenSubKey("PatchRalraRo", True)
+            regPatch.SetValue("Autenticazione", "No")
+            regPatch.SetValue("Porta", "")
+            regPatch.SetValue("Proxy", "")
+            regPatch.SetValue("Utilizzo Proxy", "Nessuno")
         End Try
 
-        Keyz.Close()
-        regHKCU.Close()
+        regPatch.Close()
+        regSoftware.Close()
 
         ' When Patch.WindowsXP is True, every install and verify control is disabled and the patch
         ' list is not loaded. Only About, Exit and the Options and About menus stay usable.
@@ -232,13 +232,13 @@ Public Class frmMain
             Next
 
             ' Verifica quali Patch sono presenti e lo confronta con l'Array delle Patch scaricabili
-            Dim RegLocMac As RegistryKey
-            Dim RegLocUsr As RegistryKey
-            Dim RegLocMacKey As RegistryKey
+            Dim regSoftware As RegistryKey
+            Dim regPatch As RegistryKey
+            Dim regSubKey As RegistryKey
 
-            RegLocMac = Registry.LocalMachine.OpenSubKey("Software", True)
-            RegLocUsr = RegLocMac.OpenSubKey("PatchRalraRo")
-            iReg = CInt(RegLocUsr.GetValue("Total"))
+            regSoftware = Registry.LocalMachine.OpenSubKey("Software", True)
+            regPatch = regSoftware.OpenSubKey("PatchRalraRo")
+            iReg = CInt(regPatch.GetValue("Total"))
 
             If iReg >= 1 Then
 
@@ -255,23 +255,23 @@ Public Class frmMain
                     For i = 1 To iReg
                         'Recupera il nome della patch del registro di sistema, rimuove l'estensione .exe dal nome e
                         'aggiunge il nome nell'Array
-                        RegLocMacKey = RegLocUsr.OpenSubKey(CStr(i))
-                        strKey = CStr(RegLocMacKey.GetValue("name"))
+                        regSubKey = regPatch.OpenSubKey(CStr(i))
+                        strKey = CStr(regSubKey.GetValue("name"))
                         ' Keeps only the first eight characters, so "KB123456.exe" becomes
                         ' "KB123456". A shorter name throws. The Catch then stops the loop, and
                         ' only the entries read so far are compared below.
                         strKey = strKey.Substring(0, 8)
                         arrPatch.Add(strKey)
-                        arrDescrizione.Add(RegLocMacKey.GetValue("description"))
-                        arrLink.Add(RegLocMacKey.GetValue("link"))
-                        arrDownload.Add(RegLocMacKey.GetValue("download"))
-                        RegLocMacKey.Close()
+                        arrDescrizione.Add(regSubKey.GetValue("description"))
+                        arrLink.Add(regSubKey.GetValue("link"))
+                        arrDownload.Add(regSubKey.GetValue("download"))
+                        regSubKey.Close()
                     Next
                 Catch ex As Exception
                     MsgBox("Si è verificato il seguente errore: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Errore")
                 Finally
-                    RegLocUsr.Close()
-                    RegLocMac.Close()
+                    regPatch.Close()
+                    regSoftware.Close()
                 End Try
 
                 'Esegue il confronto delle patch presenti con quelle rese disponibili dall'autore
@@ -286,8 +286,8 @@ Public Class frmMain
                 Next
 
             Else
-                RegLocUsr.Close()
-                RegLocMac.Close()
+                regPatch.Close()
+                regSoftware.Close()
             End If
 
             ' KB893066 and KB893803v2 are checked on every run, whatever the checkbox state, and
@@ -643,14 +643,14 @@ Public Class frmMain
         objUpdate.ShowDialog()
 
         Dim myi As Integer
-        Dim regHKCU As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
-        Dim Keyz As RegistryKey
-        Keyz = regHKCU.OpenSubKey("PatchRalraRo")
+        Dim regSoftware As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
+        Dim regPatch As RegistryKey
+        regPatch = regSoftware.OpenSubKey("PatchRalraRo")
         ' Reads Path from the registry, not from strRegPath. strRegPath is set only at load, while
         ' btnSfoglia_Click stores a new folder only in the registry.
-        Dim strPath As String = CStr(Keyz.GetValue("Path"))
-        Keyz.Close()
-        regHKCU.Close()
+        Dim strPath As String = CStr(regPatch.GetValue("Path"))
+        regPatch.Close()
+        regSoftware.Close()
 
         dropPatch.Text = ""
         lblDescrizione.Text = ""
@@ -753,18 +753,18 @@ Public Class frmMain
         Dim intCmp As Integer
         Dim strPath As String
 
-        Dim regHKCU As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
-        Dim Keyz As RegistryKey
+        Dim regSoftware As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
+        Dim regPatch As RegistryKey
         Try
-            Keyz = regHKCU.OpenSubKey("PatchRalraRo")
-            strPath = CStr(Keyz.GetValue("Path"))
+            regPatch = regSoftware.OpenSubKey("PatchRalraRo")
+            strPath = CStr(regPatch.GetValue("Path"))
         Catch ex As Exception
             MsgBox("Si è verificato il seguente errore: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Errore")
-            Keyz.Close()
-            regHKCU.Close()
+            regPatch.Close()
+            regSoftware.Close()
         Finally
-            Keyz.Close()
-            regHKCU.Close()
+            regPatch.Close()
+            regSoftware.Close()
         End Try
 
         ' If the dialog is cancelled, SelectedPath still equals the stored path, so nothing
@@ -776,16 +776,16 @@ Public Class frmMain
         If strPath <> FolderBrowser.SelectedPath Then strPath = FolderBrowser.SelectedPath & "\"
         Debug.Write("Dopo selezione Path: " & strPath)
         Try
-            regHKCU = Registry.LocalMachine.OpenSubKey("Software")
-            Keyz = regHKCU.OpenSubKey("PatchRalraRo", True)
-            Keyz.SetValue("Path", strPath)
+            regSoftware = Registry.LocalMachine.OpenSubKey("Software")
+            regPatch = regSoftware.OpenSubKey("PatchRalraRo", True)
+            regPatch.SetValue("Path", strPath)
         Catch ex As Exception
             MsgBox("Si è verificato il seguente errore: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Errore")
-            Keyz.Close()
-            regHKCU.Close()
+            regPatch.Close()
+            regSoftware.Close()
         Finally
-            Keyz.Close()
-            regHKCU.Close()
+            regPatch.Close()
+            regSoftware.Close()
         End Try
 
         Debug.Write("Path selezionato: " & strPath & vbCrLf)

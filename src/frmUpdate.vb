@@ -34,11 +34,11 @@ Public Class frmUpdate
 		Dim MenuPatchXP As New PatchXP
 
 		' APERTURA CHIAVE DI REGISTRO
-		Dim regKey2 As Microsoft.Win32.RegistryKey
-		Dim regKey1 As Microsoft.Win32.RegistryKey
+		Dim regPatch As Microsoft.Win32.RegistryKey
+		Dim regSoftware As Microsoft.Win32.RegistryKey
 
-		regKey1 = Registry.LocalMachine.OpenSubKey("Software")
-		regKey2 = regKey1.OpenSubKey("PatchRalraRo")
+		regSoftware = Registry.LocalMachine.OpenSubKey("Software")
+		regPatch = regSoftware.OpenSubKey("PatchRalraRo")
 
 		Dim strUtilizzo As String
 		Dim strProxyPort As String
@@ -47,12 +47,12 @@ Public Class frmUpdate
 		Dim strUserName As String
 		Dim strUseAuth As String
 
-		strUtilizzo = regKey2.GetValue("Utilizzo Proxy")
-		strUseAuth = regKey2.GetValue("Autenticazione")
-		strProxyPort = regKey2.GetValue("Proxy")
-		strPortNumber = regKey2.GetValue("Porta")
-		regKey2.Close()
-		regKey1.Close()
+		strUtilizzo = regPatch.GetValue("Utilizzo Proxy")
+		strUseAuth = regPatch.GetValue("Autenticazione")
+		strProxyPort = regPatch.GetValue("Proxy")
+		strPortNumber = regPatch.GetValue("Porta")
+		regPatch.Close()
+		regSoftware.Close()
 
 		strProxyPort = strProxyPort & ":" & strPortNumber
 
@@ -91,8 +91,8 @@ Public Class frmUpdate
 		Dim wResponse As WebResponse
 		Dim ReceiveStream As Stream
 		Dim NomeTag As String
-		Dim regKey2 As Microsoft.Win32.RegistryKey
-		Dim regKey1 As Microsoft.Win32.RegistryKey
+		Dim regPatch As Microsoft.Win32.RegistryKey
+		Dim regSoftware As Microsoft.Win32.RegistryKey
 
 		If strUtilizzo = "Nessuno" Then
 			wrRequest.Proxy = GlobalProxySelection.GetEmptyWebProxy
@@ -174,38 +174,38 @@ Public Class frmUpdate
 		' FINE CONTROLLO STATO SERVER
 
 		'APERTURA E SCRITTURA CHIAVE DI REGISTRO
-		regKey1 = Registry.LocalMachine.OpenSubKey("Software")
-		regKey2 = regKey1.OpenSubKey("PatchRalraRo", True)
-		Totale = regKey2.GetValue("Total")
+		regSoftware = Registry.LocalMachine.OpenSubKey("Software")
+		regPatch = regSoftware.OpenSubKey("PatchRalraRo", True)
+		Totale = regPatch.GetValue("Total")
 		NewTotale = i - Totale
 		Dim strNumero As String = NewTotale
-		regKey2.SetValue("LastUpdate", Format(Now, "dd/MM/yyyy"))
-		regKey2.SetValue("Total", i)
+		regPatch.SetValue("LastUpdate", Format(Now, "dd/MM/yyyy"))
+		regPatch.SetValue("Total", i)
 		'FINE scrittura chiave di registro
 
 		'CHIUSURA CHIAVE DI REGISTRO
-		regKey2.Close()
-		regKey1.Close()
+		regPatch.Close()
+		regSoftware.Close()
 
 		If i >= 1 Then
 			'APERTURA CHIAVE DI REGISTRO
-			regKey1 = Registry.LocalMachine.OpenSubKey("Software")
-			regKey2 = regKey1.OpenSubKey("PatchRalraRo", True)
+			regSoftware = Registry.LocalMachine.OpenSubKey("Software")
+			regPatch = regSoftware.OpenSubKey("PatchRalraRo", True)
 
 			Dim n As Integer
 			Try
 				' CREO SOTTOCHIAVI NEL REGISTRO
 				For n = 1 To i
-					regKey2.CreateSubKey(n).Close()
+					regPatch.CreateSubKey(n).Close()
 				Next
 			Catch x As Exception
 				MsgBox("Si è verificato il seguente errore: " + x.Message, MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Errore")
-				regKey2.Close()
-				regKey1.Close()
+				regPatch.Close()
+				regSoftware.Close()
 				btnAnnulla.Focus()
 			Finally
-				regKey2.Close()
-				regKey1.Close()
+				regPatch.Close()
+				regSoftware.Close()
 			End Try
 
 		Else
@@ -242,8 +242,8 @@ Public Class frmUpdate
 
 		' TAG NAME
 
-		regKey1 = Registry.LocalMachine.OpenSubKey("Software")
-		regKey2 = regKey1.OpenSubKey("PatchRalraRo")
+		regSoftware = Registry.LocalMachine.OpenSubKey("Software")
+		regPatch = regSoftware.OpenSubKey("PatchRalraRo")
 		Try
 			'  Get the response 
 			wResponse = wrRequest.GetResponse()
@@ -261,7 +261,7 @@ Public Class frmUpdate
 				If xmlReceive.NodeType = XmlNodeType.Element Then
 					NomeTag = xmlReceive.Name
 					If NomeTag = "name" Then
-						regTmpKeyWrite = regKey2.OpenSubKey(j.ToString, True)
+						regTmpKeyWrite = regPatch.OpenSubKey(j.ToString, True)
 						xmlReceive.Read()
 						regTmpKeyWrite.SetValue("name", xmlReceive.Value)
 						regTmpKeyWrite.Close()
@@ -294,8 +294,8 @@ Public Class frmUpdate
 				End If
 			End If
 			If Not regTmpKeyWrite Is Nothing Then regTmpKeyWrite.Close()
-			regKey2.Close()
-			regKey1.Close()
+			regPatch.Close()
+			regSoftware.Close()
 			prbPatch.Value = prbPatch.Maximum
 			lblStatus.ForeColor = Color.Red
 			lblStatus.Text = "Update fallito!!"
@@ -335,7 +335,7 @@ Public Class frmUpdate
 				If xmlReceive.NodeType = XmlNodeType.Element Then
 					NomeTag = xmlReceive.Name
 					If NomeTag = "file" Then
-						regTmpKeyWrite = regKey2.OpenSubKey(j.ToString, True)
+						regTmpKeyWrite = regPatch.OpenSubKey(j.ToString, True)
 						xmlReceive.Read()
 						regTmpKeyWrite.SetValue("file", xmlReceive.Value)
 						regTmpKeyWrite.Close()
@@ -374,8 +374,8 @@ Public Class frmUpdate
 			btnDownload.Enabled = True
 			btnAnnulla.Focus()
 			If Not regTmpKeyWrite Is Nothing Then regTmpKeyWrite.Close()
-			regKey2.Close()
-			regKey1.Close()
+			regPatch.Close()
+			regSoftware.Close()
 			Exit Sub
 		End Try
 
@@ -408,7 +408,7 @@ Public Class frmUpdate
 				If xmlReceive.NodeType = XmlNodeType.Element Then
 					NomeTag = xmlReceive.Name
 					If NomeTag = "dimension" Then
-						regTmpKeyWrite = regKey2.OpenSubKey(j.ToString, True)
+						regTmpKeyWrite = regPatch.OpenSubKey(j.ToString, True)
 						xmlReceive.Read()
 						regTmpKeyWrite.SetValue("dimension", xmlReceive.Value)
 						regTmpKeyWrite.Close()
@@ -447,8 +447,8 @@ Public Class frmUpdate
 			btnDownload.Enabled = True
 			btnAnnulla.Focus()
 			If Not regTmpKeyWrite Is Nothing Then regTmpKeyWrite.Close()
-			regKey2.Close()
-			regKey1.Close()
+			regPatch.Close()
+			regSoftware.Close()
 			Exit Sub
 		End Try
 
@@ -481,7 +481,7 @@ Public Class frmUpdate
 				If xmlReceive.NodeType = XmlNodeType.Element Then
 					NomeTag = xmlReceive.Name
 					If NomeTag = "description" Then
-						regTmpKeyWrite = regKey2.OpenSubKey(j.ToString, True)
+						regTmpKeyWrite = regPatch.OpenSubKey(j.ToString, True)
 						xmlReceive.Read()
 						regTmpKeyWrite.SetValue("description", xmlReceive.Value)
 						regTmpKeyWrite.Close()
@@ -520,8 +520,8 @@ Public Class frmUpdate
 			btnDownload.Enabled = True
 			btnAnnulla.Focus()
 			If Not regTmpKeyWrite Is Nothing Then regTmpKeyWrite.Close()
-			regKey2.Close()
-			regKey1.Close()
+			regPatch.Close()
+			regSoftware.Close()
 			Exit Sub
 		End Try
 
@@ -553,7 +553,7 @@ Public Class frmUpdate
 				If xmlReceive.NodeType = XmlNodeType.Element Then
 					NomeTag = xmlReceive.Name
 					If NomeTag = "link" Then
-						regTmpKeyWrite = regKey2.OpenSubKey(j.ToString, True)
+						regTmpKeyWrite = regPatch.OpenSubKey(j.ToString, True)
 						xmlReceive.Read()
 						regTmpKeyWrite.SetValue("link", xmlReceive.Value)
 						regTmpKeyWrite.Close()
@@ -592,8 +592,8 @@ Public Class frmUpdate
 			btnDownload.Enabled = True
 			btnAnnulla.Focus()
 			If Not regTmpKeyWrite Is Nothing Then regTmpKeyWrite.Close()
-			regKey2.Close()
-			regKey1.Close()
+			regPatch.Close()
+			regSoftware.Close()
 			Exit Sub
 		End Try
 
@@ -626,7 +626,7 @@ Public Class frmUpdate
 				If xmlReceive.NodeType = XmlNodeType.Element Then
 					NomeTag = xmlReceive.Name
 					If NomeTag = "download" Then
-						regTmpKeyWrite = regKey2.OpenSubKey(j.ToString, True)
+						regTmpKeyWrite = regPatch.OpenSubKey(j.ToString, True)
 						xmlReceive.Read()
 						regTmpKeyWrite.SetValue("download", xmlReceive.Value)
 						regTmpKeyWrite.Close()
@@ -677,16 +677,16 @@ Public Class frmUpdate
 				End If
 			End If
 			If Not regTmpKeyWrite Is Nothing Then regTmpKeyWrite.Close()
-			regKey2.Close()
-			regKey1.Close()
+			regPatch.Close()
+			regSoftware.Close()
 			btnAnnulla.Enabled = True
 			btnProxy.Enabled = True
 			btnDownload.Enabled = True
 			btnAnnulla.Focus()
 		End Try
 
-		regKey2.Close()
-		regKey1.Close()
+		regPatch.Close()
+		regSoftware.Close()
 		btnAnnulla.Enabled = True
 		btnProxy.Enabled = True
 		btnDownload.Enabled = True
@@ -696,16 +696,16 @@ Public Class frmUpdate
 
 	Private Sub frmUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		' APERTURA CHIAVE DI REGISTRO
-		Dim regKey2 As Microsoft.Win32.RegistryKey
-		Dim regKey1 As Microsoft.Win32.RegistryKey
+		Dim regPatch As Microsoft.Win32.RegistryKey
+		Dim regSoftware As Microsoft.Win32.RegistryKey
 
 		Try
-			regKey1 = Registry.LocalMachine.OpenSubKey("Software")
-			regKey2 = regKey1.OpenSubKey("PatchRalraRo")
-			Dim strLastUpdate As String = regKey2.GetValue("LastUpdate")
+			regSoftware = Registry.LocalMachine.OpenSubKey("Software")
+			regPatch = regSoftware.OpenSubKey("PatchRalraRo")
+			Dim strLastUpdate As String = regPatch.GetValue("LastUpdate")
 			lblLastUpdate.Text = strLastUpdate
-			regKey2.Close()
-			regKey1.Close()
+			regPatch.Close()
+			regSoftware.Close()
 
 		Catch msgerrore As Exception
 			MsgBox("Si è verificato il seguente errore: " + msgerrore.Message, MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Errore")
