@@ -197,7 +197,7 @@ Public Class PatchXP
 
     End Sub
 
-    Public Function ServicePack2() As Boolean
+    Public Function MissingServicePack2() As Boolean
         Dim regSoftware As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
         Dim regMicrosoft As RegistryKey = regSoftware.OpenSubKey("Microsoft")
         Dim regNT As RegistryKey = regMicrosoft.OpenSubKey("Windows NT")
@@ -222,7 +222,7 @@ Public Class PatchXP
         End If
     End Function
 
-    Public Function WindowsXP() As Boolean
+    Public Function NotWindowsXP() As Boolean
         Dim regSoftware As RegistryKey = Registry.LocalMachine.OpenSubKey("Software")
         Dim regMicrosoft As RegistryKey = regSoftware.OpenSubKey("Microsoft")
         Dim regNT As RegistryKey = regMicrosoft.OpenSubKey("Windows NT")

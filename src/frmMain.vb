@@ -94,9 +94,9 @@ Public Class frmMain
         regPatch.Close()
         regSoftware.Close()
 
-        ' When Patch.WindowsXP is True, every install and verify control is disabled and the patch
+        ' When Patch.NotWindowsXP is True, every install and verify control is disabled and the patch
         ' list is not loaded. Only About, Exit and the Options and About menus stay usable.
-        If Patch.WindowsXP = True Then
+        If Patch.NotWindowsXP = True Then
             lblVerify.ForeColor = Color.Red
             lblVerify.Text = "Il programma è utilizzabile unicamente sui Sistemi Operativi Microsoft© Windows XP™"
             lblPatch.ForeColor = Color.Red
@@ -192,7 +192,7 @@ Public Class frmMain
         Dim boolVerify As Boolean = True
 
         'Esegue il confronto con l'Array per verificare le Patch da Installare
-        If Patch.ServicePack2 = True Then
+        If Patch.MissingServicePack2 = True Then
             lblVerify.ForeColor = Color.Red
             lblVerify.Text = "Non risulta installato il Service Pack 2 !!"
             MsgBox("Non risulta installato il Service Pack 2 !!     " & vbCrLf & _
