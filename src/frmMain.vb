@@ -59,7 +59,6 @@ Public Class frmMain
             ' which is how the Catch below knows to create the key with its defaults. The writable
             ' open of HKLM\Software needs write access to that hive.
             intRegTotal = CInt(regPatch.GetValue("Total"))
-            Dim strReg As String = CStr(regPatch.GetValue("LastUpdate"))
             strRegPath = CStr(regPatch.GetValue("Path"))
         Catch ex As Exception
             regSoftware.CreateSubKey("PatchRalraRo").Close()
@@ -70,8 +69,8 @@ Public Class frmMain
             regPatch.SetValue("Total", "0")
             ' Paths written by this form end with a backslash. btnSfoglia_Click keeps the same
             ' form, and PatchFound shows the path as it is stored.
-            regPatch.SetValue("Path", Environment.CurrentDirectory.ToString & "\Patch\")
-            strRegPath = Environment.CurrentDirectory.ToString & "\Patch\"
+            regPatch.SetValue("Path", Environment.CurrentDirectory & "\Patch\")
+            strRegPath = Environment.CurrentDirectory & "\Patch\"
         End Try
 
         regPatch.Close()
@@ -216,7 +215,7 @@ Public Class frmMain
             Dim i As Integer
             Dim iReg As Integer
 
-            Dim numKB, strKB893066, strKB893803v2 As String
+            Dim numKB As String
 
             For i = 0 To UBound(Patch.arrKBFile)
                 ' Takes the eight characters from index 10. For a file named like
@@ -293,8 +292,7 @@ Public Class frmMain
             ' KB893066 and KB893803v2 are checked on every run, whatever the checkbox state, and
             ' in addition to the lists above. No de-duplication is done, so a KB that appears in
             ' more than one list gets more than one row.
-            strKB893066 = "KB893066"
-            If Patch.MissingKB(strKB893066) = True Then
+            If Patch.MissingKB("KB893066") = True Then
                 LogVerify.WriteMissing("KB893066", "MS05-019 - Alcune vulnerabilità in TCP/IP possono consentire l'esecuzione di codice in modalità remota e la negazione del servizio (893066)", "http://www.microsoft.com/italy/technet/security/bulletin/ms05-019.mspx")
                 boolVerify = False
                 AddRows("MS05-019 - Alcune vulnerabilità in TCP/IP possono consentire l'esecuzione di codice in modalità remota e la negazione del servizio (893066)", _
@@ -303,8 +301,7 @@ Public Class frmMain
             End If
 
             'Aggiornamento per Windows Installer 3.1 Redistributable (v2) - Italiano (KB893803v2)
-            strKB893803v2 = "KB893803v2"
-            If Patch.MissingKB(strKB893803v2) = True Then
+            If Patch.MissingKB("KB893803v2") = True Then
                 LogVerify.WriteMissing("KB893803v2", "Windows Installer 3.1 Redistributable (v2) - Italiano", "http://www.microsoft.com/downloads/details.aspx?FamilyID=889482fc-5f56-4a38-b838-de776fd4138c&displaylang=it")
                 boolVerify = False
                 AddRows("Windows Installer 3.1 Redistributable (v2) - Italiano", _
@@ -606,7 +603,7 @@ Public Class frmMain
         End If
 
         Dim strWeb As String = CStr(Patch.arrLinkNew(dropPatch.SelectedIndex))
-        Dim objScarica As Process = Process.Start(strWeb)
+        Process.Start(strWeb)
     End Sub
 
     Private Sub btnReportInst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReportInst.Click
@@ -622,13 +619,13 @@ Public Class frmMain
     Private Sub btnMS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMS.Click
         'Apre il link della pagina Microsoft
         Dim strWeb As String = CStr(dgtPatch.Item(dgtPatch.CurrentRowIndex, 1))
-        Dim objScarica As Process = Process.Start(strWeb)
+        Process.Start(strWeb)
     End Sub
 
     Private Sub btnDownload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownload.Click
         'Apre il link per scaricare la patch
         Dim strWeb As String = CStr(dgtPatch.Item(dgtPatch.CurrentRowIndex, 2))
-        Dim objScarica As Process = Process.Start(strWeb)
+        Process.Start(strWeb)
     End Sub
 
     Private Sub btnReportVerify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReportVerify.Click
@@ -669,7 +666,7 @@ Public Class frmMain
     '---------------------------------------------------------------------------------------
     Private Sub picLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picLogo.Click
         Dim strWeb As String = "http://www.ralraro.example/"
-        Dim objScarica As Process = Process.Start(strWeb)
+        Process.Start(strWeb)
     End Sub
 
     '---------------------------------------------------------------------------------------
@@ -689,10 +686,9 @@ Public Class frmMain
     '---------------------------------------------------------------------------------------
     Private Sub dgtPatch_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgtPatch.MouseUp
         Dim point As New Point(e.X, e.Y)
-        Dim myX As Object = point
         ' A click on a cell selects the whole row, so CurrentRowIndex points to the patch that the
         ' bulletin and download buttons open.
-        Dim ht As DataGrid.HitTestInfo = Me.dgtPatch.HitTest(CType(myX, Point))
+        Dim ht As DataGrid.HitTestInfo = Me.dgtPatch.HitTest(point)
         If ht.Type = DataGrid.HitTestType.Cell Then
             Me.dgtPatch.Select(ht.Row)
         End If

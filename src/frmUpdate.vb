@@ -225,7 +225,7 @@ Public Class frmUpdate
 
 		' NUMERO MASSIMO PRB UPDATE -> 36 Tags
 		prbPatch.Maximum = i * 6
-		Debug.Write("Maximun prb: " + prbPatch.Maximum.ToString + Chr(13) + Chr(10))
+		Debug.Write("Maximun prb: " + prbPatch.Maximum.ToString + vbCrLf)
 
 
 		wrRequest = WebRequest.Create("http://www.patchupdate.example/servizi/patch/patch.xml")
