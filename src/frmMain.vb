@@ -315,18 +315,18 @@ Public Class frmMain
             ' verified.
             If chkPatch.CheckState = CheckState.Unchecked Then
                 'Dichiarazione degli Array per le Patch Facoltative del SP2
-                Dim strArray() As String = {"KB887742", "KB886185", "KB898461", "KB894391"}
-                Dim strArrayIt() As String = {"Il messaggio di errore ""Stop 0x05 (INVALID_PROCESS_ATTACH_ATTEMPT)"" viene visualizzato in Windows XP Service Pack 2 o Windows Server 2003 (887742)", _
+                Dim arrKBSP2() As String = {"KB887742", "KB886185", "KB898461", "KB894391"}
+                Dim arrDescrizioneSP2() As String = {"Il messaggio di errore ""Stop 0x05 (INVALID_PROCESS_ATTACH_ATTEMPT)"" viene visualizzato in Windows XP Service Pack 2 o Windows Server 2003 (887742)", _
                                         "Aggiornamento critico per l'ambito ""Solo la rete (subnet) locale"" di Windows Firewall in Windows XP Service Pack 2 (886185)", _
                                         "Installazione di una copia permanente del programma di installazione del pacchetto di aggiornamenti per Windows versione 6.1.22.4 da parte dell'aggiornamento software 898461 (898461)", _
                                         "Una volta installato l'aggiornamento della protezione MS05-012, i nomi dei file di allegati DBCS non vengono visualizzati nei messaggi di posta elettronica in RTF ed è possibile che venga visualizzato un messaggio di errore di processo host generico (894391)"}
 
-                Dim strArrayLink() As String = {"http://support.microsoft.com/?scid=kb%3Bit%3B887742&x=5&y=11", _
+                Dim arrLinkSP2() As String = {"http://support.microsoft.com/?scid=kb%3Bit%3B887742&x=5&y=11", _
                                         "http://support.microsoft.com/default.aspx?scid=kb;it;886185", _
                                         "http://support.microsoft.com/default.aspx?scid=kb;it;898461", _
                                         "http://support.microsoft.com/kb/894391"}
 
-                Dim strArrayDownload() As String = {"http://www.microsoft.com/downloads/details.aspx?displaylang=it&FamilyID=D96EDB1C-79F0-443B-AC96-8B5DCA23F395", _
+                Dim arrDownloadSP2() As String = {"http://www.microsoft.com/downloads/details.aspx?displaylang=it&FamilyID=D96EDB1C-79F0-443B-AC96-8B5DCA23F395", _
                                         "http://download.microsoft.com/download/a/6/5/a6568b83-298e-43a6-afae-348ea983261d/WindowsXP-KB886185-x86-ita.exe", _
                                         "http://www.microsoft.com/downloads/details.aspx?displaylang=it&FamilyID=50C334E1-9A67-4B99-A65A-069B79267856", _
                                         "http://download.microsoft.com/download/1/b/6/1b6b639c-db24-4fb1-9c82-c8f84d7167b2/WindowsXP-KB894391-x86-ITA.exe"}
@@ -335,11 +335,11 @@ Public Class frmMain
                 Dim strSP2 As String
 
                 For i = 0 To 3
-                    strSP2 = strArray(i)
+                    strSP2 = arrKBSP2(i)
                     If Patch.MissingKB(strSP2) = True Then
-                        LogVerify.WriteMissing(strSP2, strArrayIt(i), strArrayLink(i))
+                        LogVerify.WriteMissing(strSP2, arrDescrizioneSP2(i), arrLinkSP2(i))
                         boolVerify = False
-                        AddRows(strArrayIt(i), strArrayLink(i), strArrayDownload(i))
+                        AddRows(arrDescrizioneSP2(i), arrLinkSP2(i), arrDownloadSP2(i))
                     End If
                 Next
 
@@ -506,7 +506,7 @@ Public Class frmMain
         Dim strText As String = lblPatch.Text
         Try
             prbPatch.Minimum = 0
-            ' Ten bar units per patch. With 4 patches, Maximum is 40 and inte is 40 \ 4 = 10.
+            ' Ten bar units per patch. With 4 patches, Maximum is 40 and intStep is 40 \ 4 = 10.
             prbPatch.Maximum = Patch.arrFileOk.Count * 10
             prbPatch.Visible = True
             prbPatch.Value = 1
@@ -529,9 +529,9 @@ Public Class frmMain
             chkPatch.Enabled = False
             btnReportInst.Enabled = False
             prbPatch.Value = 3
-            Dim myi As Int32, inte As Int32
+            Dim myi As Int32, intStep As Int32
             Dim strPatch As String
-            inte = prbPatch.Maximum \ Patch.arrFileOk.Count
+            intStep = prbPatch.Maximum \ Patch.arrFileOk.Count
             For myi = 0 To Patch.arrFileOk.Count - 1
                 strPatch = CStr(Patch.arrFileDrop(myi))
                 ' The "of" count uses intTotalPatch, while the loop runs over arrFileOk.Count. The
@@ -546,14 +546,14 @@ Public Class frmMain
                     System.Threading.Thread.Sleep(100)
                 Loop
                 If HotFix.ExitCode <> 0 And HotFix.ExitCode <> 3010 Then Throw New Exception("installazione di " & strPatch & " non riuscita (codice " & HotFix.ExitCode & ")")
-                ' On the first patch the bar still holds the starting 3, so it is set to inte and
+                ' On the first patch the bar still holds the starting 3, so it is set to intStep and
                 ' not incremented. With 4 patches the values go 10, 20, 30, 40 and end exactly at
                 ' Maximum.
                 If prbPatch.Value = 3 Then
-                    prbPatch.Value = inte
+                    prbPatch.Value = intStep
                     Debug.Write("Valore ProgressBar: " & prbPatch.Value.ToString & vbCrLf)
                 Else
-                    prbPatch.Value = prbPatch.Value + inte
+                    prbPatch.Value = prbPatch.Value + intStep
                     Debug.Write("Valore ProgressBar: " & prbPatch.Value.ToString & vbCrLf)
                 End If
                 LogInstall.WriteInstall(strPatch, CStr(Patch.arrDescrizioneOk(myi)), CStr(Patch.arrLinkNew(myi)))
@@ -672,7 +672,7 @@ Public Class frmMain
     '---------------------------------------------------------------------------------------
     ' Uscita dal programma
     '---------------------------------------------------------------------------------------
-    Private Sub btnEsci_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
+    Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
         ' frmMain_Closing asks for confirmation, so the question is asked once.
         Me.Close()
     End Sub
@@ -887,7 +887,7 @@ Public Class frmMain
     End Sub
 
     Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
-        btnEsci_Click(Nothing, Nothing)
+        btnExit_Click(Nothing, Nothing)
     End Sub
 
     Private Sub mnuInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInfo.Click

@@ -31,7 +31,7 @@ Public Class frmUpdate
 		btnAnnulla.Enabled = False
 		btnProxy.Enabled = False
 
-		Dim MenuPatchXP As New PatchXP
+		Dim Patch As New PatchXP
 
 		' APERTURA CHIAVE DI REGISTRO
 		Dim regPatch As Microsoft.Win32.RegistryKey
@@ -73,7 +73,7 @@ Public Class frmUpdate
 		End If
 
 		UpdateRegistryPatch(strUtilizzo, myProxy)
-		MenuPatchXP.UpdateArrayList()
+		Patch.UpdateArrayList()
 
 	End Sub
 
